@@ -1264,9 +1264,8 @@ Public Class navigation_passwords_aspx
         Me.SetStringResourcePointer(__stringResource, 0)
         Me.__BuildControlTree(Me)
         Me.AddWrappedFileDependencies(__fileDependencies)
-        ' Applied to the page after the tree is built. Child controls inherit this mode unless
-        ' they set their own.
-        Me.ValidateRequestMode = System.Web.UI.ValidateRequestMode.Disabled
+        ' Request validation is off for this page through web.config (pages validateRequest and
+        ' httpRuntime requestValidationMode), since Mono's Control has no ValidateRequestMode.
     End Sub
 
     <DebuggerNonUserCode()>
