@@ -27,7 +27,12 @@ Namespace Passwordstate
         ''' </summary>
         Public Shared Function QueryPasswordListsNavTree(ByVal filter As String, ByVal isPhrase As Boolean, ByVal showFavorites As String, ByVal nodeLimit As Integer) As DataTable
             Dim conditions As String = " AND l.PasswordListID IN (SELECT PasswordListID FROM UserTree)"
-            If showFavorites = "True" Then conditions &= " AND (l.Folder = 1 OR s.Favorite = 1)"
+            If showFavorites = "True" Then
+                conditions &= " AND (l.Folder = 1 OR s.Favorite = 1)"
+            ElseIf filter = "" And HttpContext.Current.Session("PasswordsLoadOnDemand") = "True" Then
+                ' Loaded on demand, the tree starts with its top level: the page fetches a folder's rows as it expands.
+                conditions &= " AND l.ParentListID = 0"
+            End If
             Return QueryRows(UserTree & Columns & conditions, filter, isPhrase, nodeLimit)
         End Function
 
