@@ -92,6 +92,9 @@ Public Class JobTests
 
         user.Click("TogglePLButton")
         Assert.Equal(AllLists, user.Lists())
+
+        user.Click("TogglePLButton").PostBack("RadComboBox1", "", "RadComboBox1=web")
+        Assert.Equal("6", user.Lists())
     End Sub
 
     <Fact>

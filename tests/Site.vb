@@ -171,12 +171,12 @@ Public Class Browser
     End Function
 
     ''' <summary>
-    ''' The tree's nodes by value, each with its parent, text and rendered tag.
+    ''' The tree's nodes by value, each with its parent, text and rendered tags (the node's, its image's and its text's).
     ''' </summary>
     Public Function Tree() As Dictionary(Of String, TreeNode)
         Dim nodes As New Dictionary(Of String, TreeNode)
         Dim open As New Stack(Of TreeNode)
-        For Each token As Match In Regex.Matches(Html, "<li class=""rtLI""[^>]*>|</li>|<span class=""rtIn""[^>]*>([^<]*)</span>|<a class=""rtPlus""")
+        For Each token As Match In Regex.Matches(Html, "<li class=""rtLI""[^>]*>|</li>|<span class=""rtIn""[^>]*>([^<]*)</span>|<a class=""rtPlus""|<img class=""rtImg""[^>]*>")
             If token.Value.StartsWith("<li") Then
                 Dim node As New TreeNode With {.Tag = token.Value, .Parent = If(open.Count > 0, open.Peek, Nothing)}
                 node.Value = node.Attribute("data-value")
@@ -187,7 +187,7 @@ Public Class Browser
             ElseIf token.Value.StartsWith("<a") Then
                 open.Peek.HasExpandLink = True
             Else
-                open.Peek.Text = token.Groups(1).Value
+                If token.Value.StartsWith("<span") Then open.Peek.Text = token.Groups(1).Value
                 open.Peek.Tag &= token.Value
             End If
         Next
