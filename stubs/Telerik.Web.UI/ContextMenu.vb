@@ -56,18 +56,6 @@ Public Class RadTreeViewContextMenuCollection
         MyBase.InsertItem(index, item)
         _tree.Controls.Add(item)
     End Sub
-
-    Protected Overrides Sub RemoveItem(index As Integer)
-        _tree.Controls.Remove(Me(index))
-        MyBase.RemoveItem(index)
-    End Sub
-
-    Protected Overrides Sub ClearItems()
-        For Each menu In Me
-            _tree.Controls.Remove(menu)
-        Next
-        MyBase.ClearItems()
-    End Sub
 End Class
 
 Public Class RadTreeNodeBinding

@@ -98,11 +98,6 @@ Public Class RadTreeNodeCollection
         End If
     End Sub
 
-    Protected Overrides Sub SetItem(index As Integer, item As RadTreeNode)
-        RemoveItem(index)
-        InsertItem(index, item)
-    End Sub
-
     Protected Overrides Sub RemoveItem(index As Integer)
         Me(index).Owner = Nothing
         MyBase.RemoveItem(index)
