@@ -60,9 +60,7 @@ Public Class RadTreeNode
 
     ' Every node below this one, depth first, in a new list.
     Public Function GetAllNodes() As IList(Of RadTreeNode)
-        Dim all As New List(Of RadTreeNode)
-        Nodes.Collect(all)
-        Return all
+        Return Nodes.GetAllNodes()
     End Function
 
     Public Sub Remove()
@@ -110,12 +108,15 @@ Public Class RadTreeNodeCollection
         MyBase.ClearItems()
     End Sub
 
-    Friend Sub Collect(all As List(Of RadTreeNode))
+    ' Every node in this collection and below, depth first, in a new list.
+    Friend Function GetAllNodes() As IList(Of RadTreeNode)
+        Dim all As New List(Of RadTreeNode)
         For Each n In Me
             all.Add(n)
-            n.Nodes.Collect(all)
+            all.AddRange(n.Nodes.GetAllNodes())
         Next
-    End Sub
+        Return all
+    End Function
 End Class
 
 ' Keeps its nodes in control state (the page turns view state off) and renders them as nested lists.
@@ -156,9 +157,7 @@ Public Class RadTreeView
 
     ' Every node in the tree, depth first, in a new list.
     Public Function GetAllNodes() As IList(Of RadTreeNode)
-        Dim all As New List(Of RadTreeNode)
-        Nodes.Collect(all)
-        Return all
+        Return Nodes.GetAllNodes()
     End Function
 
     Public Function FindNodeByValue(value As String) As RadTreeNode
