@@ -20,20 +20,23 @@ Namespace Passwordstate
             " LEFT JOIN UserPasswordListSettings s ON s.PasswordListID = l.PasswordListID AND s.UserID = @p0" &
             " WHERE 1 = 1"
 
+        ' The rows of the user's tree.
+        Private Const UserTreeRows As String = UserTree & Columns & " AND l.PasswordListID IN (SELECT PasswordListID FROM UserTree)"
+
         ''' <summary>
         ''' The user's tree. The filter keeps the rows whose name holds the phrase, or every word of it; with
         ''' showFavorites "True" only the favourite lists and the folders come back; nodeLimit above 0 caps
         ''' the rows.
         ''' </summary>
         Public Shared Function QueryPasswordListsNavTree(ByVal filter As String, ByVal isPhrase As Boolean, ByVal showFavorites As String, ByVal nodeLimit As Integer) As DataTable
-            Dim conditions As String = " AND l.PasswordListID IN (SELECT PasswordListID FROM UserTree)"
+            Dim conditions As String = ""
             If showFavorites = "True" Then
                 conditions &= " AND (l.Folder = 1 OR s.Favorite = 1)"
             ElseIf filter = "" And HttpContext.Current.Session("PasswordsLoadOnDemand") = "True" Then
                 ' Loaded on demand, the tree starts with its top level: the page fetches a folder's rows as it expands.
                 conditions &= " AND l.ParentListID = 0"
             End If
-            Return QueryRows(UserTree & Columns & conditions, filter, isPhrase, nodeLimit)
+            Return QueryRows(UserTreeRows & conditions, filter, isPhrase, nodeLimit)
         End Function
 
         ''' <summary>
@@ -47,14 +50,14 @@ Namespace Passwordstate
         ''' The rows of the user's tree directly under parentId.
         ''' </summary>
         Public Shared Function GetPasswordsChildNodes(ByVal parentId As Object) As DataTable
-            Return QueryRows(UserTree & Columns & " AND l.PasswordListID IN (SELECT PasswordListID FROM UserTree) AND l.ParentListID = @p1", "", False, 0, Val(parentId))
+            Return QueryRows(UserTreeRows & " AND l.ParentListID = @p1", "", False, 0, Val(parentId))
         End Function
 
         ''' <summary>
         ''' The folders of the user's tree directly under parentId (0, or unset, is the top).
         ''' </summary>
         Public Shared Function GetTopLevelFolderStructure(ByVal parentId As Object) As DataTable
-            Return QueryRows(UserTree & Columns & " AND l.PasswordListID IN (SELECT PasswordListID FROM UserTree) AND l.Folder = 1 AND l.ParentListID = @p1", "", False, 0, Val(parentId))
+            Return QueryRows(UserTreeRows & " AND l.Folder = 1 AND l.ParentListID = @p1", "", False, 0, Val(parentId))
         End Function
 
         Private Shared Function QueryRows(ByVal sql As String, ByVal filter As String, ByVal isPhrase As Boolean, ByVal nodeLimit As Integer, ByVal ParamArray more() As Object) As DataTable
