@@ -55,11 +55,12 @@ Public Class navigation_passwords
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
+        ' Every request, postbacks included, needs a signed-in session.
+        Passwordstate.Common.QuerySessionStatus(Page.Request.Url.AbsolutePath)
+
         ' The first load does all of the setup. A postback only recomputes the tree height, and
         ' the event handlers rebind the tree themselves.
         If Not Page.IsPostBack Then
-
-            Passwordstate.Common.QuerySessionStatus(Page.Request.Url.AbsolutePath)
 
             litHead.Text = System.Environment.NewLine + Passwordstate.Common.ReturnCSSStyling()
 
@@ -728,8 +729,9 @@ Public Class navigation_passwords
             RadAjaxManager1.AjaxSettings.AddAjaxSetting(RadAjaxManager1, RadTreeView1)
 
             ' A plain rebind leaves on-demand folders empty. The top-level folders under
-            ' ParentNodeID are reloaded so their children appear again.
-            If Session("PasswordsLoadOnDemand") = "True" Then
+            ' ParentNodeID are reloaded so their children appear again. A search, favourites or
+            ' show-all rebind already holds the rows to show, so it is left as it is.
+            If Session("PasswordsLoadOnDemand") = "True" And Session("ShowAllPasswordLists") <> True And ShowFavoritePasswordLists.Text <> "True" And RadComboBox1.Text = "" Then
                 Dim dtRootFolders As DataTable = Passwordstate.PasswordList.GetTopLevelFolderStructure(Session("ParentNodeID"))
 
                 For Each dr As DataRow In dtRootFolders.Rows

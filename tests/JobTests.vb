@@ -109,6 +109,9 @@ Public Class JobTests
         Assert.Equal("1", tree("2").Parent.Value)
         Assert.True(tree("3").HasExpandLink)
         Assert.False(tree.ContainsKey("4"))
+
+        ' Expanded by the expand-all link before its rows are loaded, a folder can still load them.
+        Assert.True(New Browser(site).SignIn("PasswordsLoadOnDemand=True").PostBack("TogglePLButton2").Tree()("1").HasExpandLink)
     End Sub
 
     <Fact>
@@ -120,6 +123,12 @@ Public Class JobTests
         Assert.Equal("1", tree("3").Parent.Value)
         Assert.Equal("10", tree("11").Parent.Value)
         Assert.True(tree("11").HasExpandLink)
+
+        ' Favourites, a search and show-all keep their rows.
+        Dim onDemand = New Browser(site).SignIn("PasswordsLoadOnDemand=True")
+        Assert.Equal("1,3,4,5", onDemand.PostBack("ToggleFavoritesButton").PostBack("RadAjaxManager1", "4").Lists())
+        Assert.Equal("1", New Browser(site).SignIn("PasswordsLoadOnDemand=True").PostBack("RadComboBox1", "", "RadComboBox1=infra").PostBack("RadAjaxManager1", "4").Lists())
+        Assert.Contains("12", New Browser(site).SignIn("PasswordsLoadOnDemand=True&ShowAllPasswordLists=True").PostBack("RadAjaxManager1", "4").Lists().Split(","c))
     End Sub
 
     <Fact>
@@ -130,6 +139,11 @@ Public Class JobTests
         Using response = request.GetResponse()
             Assert.Equal("/logon.aspx?ReturnUrl=%2fnavigation%2fpasswords.aspx", response.Headers("Location"))
         End Using
+
+        ' So does a postback whose session has ended: here, one sent without the session's cookie.
+        Dim ended As New Browser(site) With {.Html = New Browser(site).SignIn().Html, .FollowRedirects = False}
+        ended.PostBack("RadComboBox1", "", "RadComboBox1=web")
+        Assert.Equal("/logon.aspx?ReturnUrl=%2fnavigation%2fpasswords.aspx", ended.Location)
     End Sub
 
     <Fact>

@@ -19,6 +19,7 @@ Public Class RuleTests
         Assert.Equal("6", Search("""web sites"""))
         Assert.Equal("", Search("""sites web"""))
         Assert.Equal("9", Search("other", "ShowAllPasswordLists=True"))
+        Assert.Equal("13", Search("équipe", "UserID=2"))
     End Sub
 
     <Fact>

@@ -11,15 +11,16 @@ Public Class SiteFixture
 
     ' User 1: folders 1, 3, 7, 10 and 11 with lists under them; no permission on 3 or 9 (9 shows in show-all
     ' only). Lists 4 and 5 are favourites; folder 10 holds only the folder 11, which holds a non-favourite.
+    ' User 2: lists 6 and 13.
     Private Const Rows As String = "
 INSERT INTO PasswordLists (PasswordListID, ParentListID, PasswordList, Folder, PrivatePasswordList, ManualFolderPermissions, PropagatePermissions, PreventDragDrop, ImageFileName) VALUES
  (1, 0, 'Infrastructure', 1, 0, 1, 0, 0, ''), (2, 1, 'Servers & Routers', 0, 0, 0, 0, 1, 'server.png'),
  (3, 1, 'Network', 1, 0, 1, 1, 0, ''), (4, 3, 'Switches', 0, 0, 0, 0, 1, ''), (5, 0, 'Personal', 0, 1, 0, 0, 0, ''),
  (6, 0, 'Web Sites', 0, 0, 0, 0, 0, ''), (7, 0, 'Archive', 1, 0, 0, 0, 0, ''), (8, 7, 'Old Keys', 0, 0, 0, 0, 0, ''),
  (9, 0, 'Other Team', 0, 0, 0, 0, 0, ''), (10, 0, 'Empty Parent', 1, 0, 0, 1, 0, ''), (11, 10, 'Empty Child', 1, 0, 0, 0, 0, ''),
- (12, 11, 'Unused', 0, 0, 0, 0, 0, '');
+ (12, 11, 'Unused', 0, 0, 0, 0, 0, ''), (13, 0, 'Équipe', 0, 0, 0, 0, 0, '');
 INSERT INTO PasswordListPermissions VALUES (1, 1, 'A'), (1, 2, 'A'), (1, 4, 'V'), (1, 5, 'A'), (1, 6, 'M'), (1, 7, 'G'),
- (1, 8, 'V'), (1, 10, 'A'), (1, 11, 'A'), (1, 12, 'V'), (2, 6, 'A');
+ (1, 8, 'V'), (1, 10, 'A'), (1, 11, 'A'), (1, 12, 'V'), (2, 6, 'A'), (2, 13, 'A');
 INSERT INTO UserPasswordListSettings VALUES (1, 1, 1, 0), (1, 7, 0, 0), (1, 4, NULL, 1), (1, 5, NULL, 1);
 INSERT INTO FeatureAccess VALUES (1, 'Add Folder'), (1, 'Create Folders in Passwords Home'), (1, 'Drag and Drop Password Lists in Navigation Tree');
 "
@@ -104,6 +105,8 @@ End Class
 Public Class Browser
     Public Const Page As String = "/navigation/passwords.aspx"
     Public Html As String
+    Public FollowRedirects As Boolean = True
+    Public Location As String ' where the last response sent the browser, when FollowRedirects is off
     Private ReadOnly site As SiteFixture
     Private ReadOnly cookies As New CookieContainer
 
@@ -128,6 +131,7 @@ Public Class Browser
     Public Function Open(path As String, Optional form As String = Nothing) As String
         Dim request = CType(WebRequest.Create(site.BaseUrl & path), HttpWebRequest)
         request.CookieContainer = cookies
+        request.AllowAutoRedirect = FollowRedirects
         If form IsNot Nothing Then
             Dim bytes = Text.Encoding.UTF8.GetBytes(form)
             request.Method = "POST"
@@ -137,6 +141,7 @@ Public Class Browser
             End Using
         End If
         Using response = request.GetResponse(), reader As New StreamReader(response.GetResponseStream())
+            Location = response.Headers("Location")
             Html = reader.ReadToEnd()
         End Using
         Return Html

@@ -10,6 +10,21 @@ Namespace Passwordstate
     ''' </summary>
     Friend Module Database
 
+        ' SQLite's own lower() changes only ASCII letters. The page lowers a search with .NET's ToLower, so the
+        ' names searched are lowered the same way.
+        Sub New()
+            SqliteFunction.RegisterFunction(GetType(Lower))
+        End Sub
+
+        <SqliteFunction(Name:="lower", Arguments:=1, FuncType:=FunctionType.Scalar)>
+        Private Class Lower
+            Inherits SqliteFunction
+
+            Public Overrides Function Invoke(ByVal args() As Object) As Object
+                Return args(0).ToString.ToLower
+            End Function
+        End Class
+
         Function Query(ByVal sql As String, ByVal ParamArray values() As Object) As DataTable
             Dim table As New DataTable
             Using connection As New SqliteConnection(ConfigurationManager.ConnectionStrings("Passwords").ConnectionString)

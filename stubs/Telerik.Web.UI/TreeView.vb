@@ -318,7 +318,8 @@ Public Class RadTreeView
                 w.WriteAttribute(k, n.Attributes(k), True)
             Next
             w.Write(">")
-            If n.ExpandMode = TreeNodeExpandMode.ServerSideCallBack AndAlso Not n.Expanded Then
+            ' A load-on-demand node whose children are not loaded yet, expanded or not, offers the expand link.
+            If n.ExpandMode = TreeNodeExpandMode.ServerSideCallBack AndAlso n.Nodes.Count = 0 Then
                 w.Write("<a class=""rtPlus""")
                 w.WriteAttribute("href", Page.ClientScript.GetPostBackClientHyperlink(Me, n.Value), True)
                 w.Write(">+</a>")
