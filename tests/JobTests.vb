@@ -125,8 +125,7 @@ Public Class JobTests
         Assert.True(tree("11").HasExpandLink)
 
         ' Favourites, a search and show-all keep their rows.
-        Dim onDemand = New Browser(site).SignIn("PasswordsLoadOnDemand=True")
-        Assert.Equal("1,3,4,5", onDemand.PostBack("ToggleFavoritesButton").PostBack("RadAjaxManager1", "4").Lists())
+        Assert.Equal("1,3,4,5", New Browser(site).SignIn("PasswordsLoadOnDemand=True").PostBack("ToggleFavoritesButton").PostBack("RadAjaxManager1", "4").Lists())
         Assert.Equal("1", New Browser(site).SignIn("PasswordsLoadOnDemand=True").PostBack("RadComboBox1", "", "RadComboBox1=infra").PostBack("RadAjaxManager1", "4").Lists())
         Assert.Contains("12", New Browser(site).SignIn("PasswordsLoadOnDemand=True&ShowAllPasswordLists=True").PostBack("RadAjaxManager1", "4").Lists().Split(","c))
     End Sub
