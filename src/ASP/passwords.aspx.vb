@@ -28,7 +28,7 @@ Public Class navigation_passwords_aspx
 
     ''' <summary>
     ''' False means handlers such as Page_Load are not wired up by their names. Every handler has to
-    ''' be attached explicitly, as the tree's NodeExpand handler is at 848.
+    ''' be attached explicitly, as the tree's NodeExpand handler is in __BuildControlRadTreeView1.
     ''' </summary>
     Protected Overrides ReadOnly Property SupportAutoEvents As Boolean
         Get
@@ -78,7 +78,7 @@ Public Class navigation_passwords_aspx
     ''' Writes the head script by alternating chunks of the page's string resource with values known
     ''' only at request time. Each chunk starts where the previous one ends: 0+1180=1180,
     ''' 1180+622=1802, and so on up to 22946+754=23700. Resizing or inserting a chunk means shifting
-    ''' every later offset, including the literals at 115 and 877.
+    ''' every later offset, including the resource literals at 23700 and 24423.
     ''' </summary>
     Private Sub __RenderRadCodeBlock1(ByVal __w As HtmlTextWriter, ByVal parameterContainer As Control)
         Me.WriteUTF8ResourceString(__w, 0, 1180, True)
@@ -106,8 +106,8 @@ Public Class navigation_passwords_aspx
         __w.Write("';" & vbCrLf & "    var AllowViewPasswordListPermissions = '")
         __w.Write(Session("AllowViewPasswordListPermissions"))
         Me.WriteUTF8ResourceString(__w, 5311, 375, True)
-        ' NestedPasswordLists is written here and again at 96, so the script holds the same value
-        ' in two places.
+        ' NestedPasswordLists is written here and again after the create flags, so the script holds
+        ' the same value in two places.
         __w.Write(Session("NestedPasswordLists"))
         Me.WriteUTF8ResourceString(__w, 5686, 1995, True)
         __w.Write(Session("CreatePasswordFolders"))
@@ -335,8 +335,8 @@ Public Class navigation_passwords_aspx
     End Sub
 
     ''' <summary>
-    ''' Setting 9 at 507 names the same initiator, ToggleFavoritesButton. That setting adds the
-    ''' loading panel over the tree and the search box.
+    ''' Setting 9 (__BuildControl__control48) names the same initiator, ToggleFavoritesButton. That
+    ''' setting adds the loading panel over the tree and the search box.
     ''' </summary>
     <DebuggerNonUserCode()>
     Private Function __BuildControl__control19() As Telerik.Web.UI.AjaxSetting
@@ -433,8 +433,8 @@ Public Class navigation_passwords_aspx
     End Sub
 
     ''' <summary>
-    ''' Setting 8 at 475 also names EraseButton as its initiator. That setting puts the loading
-    ''' panel over the tree.
+    ''' Setting 8 (__BuildControl__control45) also names EraseButton as its initiator. That setting
+    ''' puts the loading panel over the tree.
     ''' </summary>
     <DebuggerNonUserCode()>
     Private Function __BuildControl__control30() As Telerik.Web.UI.AjaxSetting
