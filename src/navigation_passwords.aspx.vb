@@ -172,7 +172,6 @@ Public Class navigation_passwords
         Dim FilterCriteria_IsPhrase As Boolean = False
 
         Dim objPasswordLists As New DataTable
-        Dim nodeNumber As Integer = 0
 
         ' Set Filter criteria to lowercase as we do comparisons below on all lowercase fields for the Filter Criteria
         FilterCriteria = FilterCriteria.ToLower
@@ -265,7 +264,6 @@ Public Class navigation_passwords
         rootNode.Selected = True
         rootNode.Expanded = True
 
-        Dim lastNode As String = ""
         Dim strFolderPermissionData As String = ""
         Dim authenticatedUsers As String
 
@@ -278,9 +276,8 @@ Public Class navigation_passwords
             Else
 
                 nodeCount = nodeCount + 1
-                rootNode = treeView.FindNodeByValue(dr("PasswordListID"))
+                Dim node As RadTreeNode = treeView.FindNodeByValue(dr("PasswordListID"))
 
-                Dim strFolderPermission As String = ""
                 authenticatedUsers = ""
 
                 strFolderPermissionData = dr("Permissions").ToString
@@ -300,116 +297,116 @@ Public Class navigation_passwords
                 If dr("Folder").ToString = "True" Then
 
                     If dr("ManualFolderPermissions") = True And dr("PropagatePermissions") = True Then
-                        rootNode.ImageUrl = "~/images/folder_p.png"
+                        node.ImageUrl = "~/images/folder_p.png"
                     End If
                     If dr("ManualFolderPermissions") = False And dr("PropagatePermissions") = True Then
-                        rootNode.ImageUrl = "~/images/folder_p.png"
+                        node.ImageUrl = "~/images/folder_p.png"
                     End If
                     If dr("ManualFolderPermissions") = True And dr("PropagatePermissions") = False Then
-                        rootNode.ImageUrl = "~/images/folder_m.png"
+                        node.ImageUrl = "~/images/folder_m.png"
                     End If
                     If dr("ManualFolderPermissions") = False And dr("PropagatePermissions") = False Then
-                        rootNode.ImageUrl = "~/images/folder_i.png"
+                        node.ImageUrl = "~/images/folder_i.png"
                     End If
 
                 End If
 
-                rootNode.Attributes.Add("Folder", dr("Folder").ToString)
-                rootNode.Attributes.Add("SiteID", dr("SiteID").ToString)
-                rootNode.Attributes.Add("PrivatePasswordList", dr("PrivatePasswordList").ToString)
-                rootNode.Attributes.Add("PropagatePermissions", dr("PropagatePermissions").ToString)
-                rootNode.Attributes.Add("Permissions", strFolderPermissionData)
+                node.Attributes.Add("Folder", dr("Folder").ToString)
+                node.Attributes.Add("SiteID", dr("SiteID").ToString)
+                node.Attributes.Add("PrivatePasswordList", dr("PrivatePasswordList").ToString)
+                node.Attributes.Add("PropagatePermissions", dr("PropagatePermissions").ToString)
+                node.Attributes.Add("Permissions", strFolderPermissionData)
                 ' SortSeed is derived from the list ID with the same key in all three node
                 ' builders; keep them in step.
-                rootNode.Attributes.Add("SortSeed", Passwordstate.Crypto.XOREncryption("9119", dr("PasswordListID").ToString))
+                node.Attributes.Add("SortSeed", Passwordstate.Crypto.XOREncryption("9119", dr("PasswordListID").ToString))
 
                 ' Prevent the Enterprise Admin feature from draging the password list
                 If Session("PassiveNode") = True Then
-                    rootNode.AllowDrag = False
+                    node.AllowDrag = False
                 Else
                     ' Users must have admin access, and Prevent Drag Drop should be false, in order to be able to drag'n'drop
                     If dr("PreventDragDrop") = "True" And strFolderPermissionData <> "A" Then
-                        rootNode.AllowDrag = False
+                        node.AllowDrag = False
                     End If
                 End If
 
                 ' The list passed in is marked selected in addition to the root.
                 If intPasswordListID = dr("PasswordListID") Then
-                    rootNode.Selected = True
+                    node.Selected = True
                 End If
 
                 ' Set Images for Password List nodes here, depending on the Image chosen to represent that Password List
                 If dr("Folder").ToString = "False" Then
                     If dr("ImageFileName").ToString <> "" Then
-                        rootNode.ImageUrl = "~/images/LookupImages/" & dr("ImageFileName").ToString
+                        node.ImageUrl = "~/images/LookupImages/" & dr("ImageFileName").ToString
                     Else
-                        rootNode.ImageUrl = "~/images/bullet_key.png"
+                        node.ImageUrl = "~/images/bullet_key.png"
                     End If
                 End If
 
                 ' This reads: If the User's permissions for the Password List is blank, change the nodes text colour to indicate no permissions on the list
-                If strFolderPermissionData = "" Then rootNode.ForeColor = System.Drawing.Color.Firebrick
+                If strFolderPermissionData = "" Then node.ForeColor = System.Drawing.Color.Firebrick
 
                 ' In show-all mode an empty state expands every node, "ShowAll" collapses, and any
                 ' other state expands.
                 If Session("ShowAllPasswordLists") = True Then
                     If Session("TogglePLState") = "" Then
-                        rootNode.Expanded = True
+                        node.Expanded = True
                     Else
                         If Session("TogglePLState") = "ShowAll" Then
-                            rootNode.Expanded = False
+                            node.Expanded = False
                         Else
-                            rootNode.Expanded = True
+                            node.Expanded = True
                         End If
                     End If
                 ElseIf Session("PasswordsLoadOnDemand") = "False" Then
                     If ShowFavoritePasswordLists = "True" Then
-                        rootNode.Expanded = True
+                        node.Expanded = True
                     Else
                         If Session("CollapseTree") = "True" Then
-                            rootNode.Expanded = False
+                            node.Expanded = False
                         Else
                             If Session("TogglePLState") = "" Then
                                 If dr("Expanded").ToString = "False" Then
-                                    rootNode.Expanded = False
+                                    node.Expanded = False
                                 Else
                                     If dr("Expanded").ToString = "True" Then
-                                        rootNode.Expanded = True
+                                        node.Expanded = True
                                     Else
-                                        rootNode.Expanded = False
+                                        node.Expanded = False
                                     End If
                                 End If
                             Else
                                 If Session("TogglePLState") = "ShowAll" Then
-                                    rootNode.Expanded = True
+                                    node.Expanded = True
                                 Else
-                                    rootNode.Expanded = False
+                                    node.Expanded = False
                                 End If
                             End If
                         End If
 
                         ' An active filter forces expansion so matches are not hidden inside
                         ' collapsed folders.
-                        If FilterCriteria <> "" Then rootNode.Expanded = True
+                        If FilterCriteria <> "" Then node.Expanded = True
                     End If
                 Else
 
                     If ShowFavoritePasswordLists = "True" Then
-                        rootNode.Expanded = True
+                        node.Expanded = True
                     Else
                         ' In on-demand mode folders are left unpopulated. ServerSideCallBack makes
                         ' an expand call RadTreeView1_NodeExpand to fetch their children.
                         ' Favourites skip this because the query already returns them expanded.
-                        If Session("TogglePLState") = "ShowAll" Then rootNode.Expanded = True
+                        If Session("TogglePLState") = "ShowAll" Then node.Expanded = True
 
                         ' Set the folders themselved to load on-demand
                         If dr("Folder").ToString = "True" Then
-                            rootNode.ExpandMode = TreeNodeExpandMode.ServerSideCallBack
+                            node.ExpandMode = TreeNodeExpandMode.ServerSideCallBack
                         End If
 
                     End If
 
-                    If FilterCriteria <> "" Then rootNode.Expanded = True
+                    If FilterCriteria <> "" Then node.Expanded = True
 
                 End If
 
@@ -431,7 +428,7 @@ Public Class navigation_passwords
                         End If
                     Next
                     If i = 0 Then
-                        nodeCount = nodeCount + -1
+                        nodeCount = nodeCount - 1
                         node.Remove()
                     End If
                     i = 0
@@ -450,11 +447,7 @@ Public Class navigation_passwords
     ''' </summary>
     Private Shared Function GetChildNodes(ByVal parentId As String) As DataTable
 
-        Dim dtNav As New DataTable
-
-        dtNav = Passwordstate.PasswordList.GetPasswordsChildNodes(parentId)
-
-        Return dtNav
+        Return Passwordstate.PasswordList.GetPasswordsChildNodes(parentId)
 
     End Function
 
@@ -467,7 +460,6 @@ Public Class navigation_passwords
         Dim dtChildNodes As DataTable = GetChildNodes(e.Node.Value)
         Dim nodeCount As Integer = 0
         Dim strFolderPermissionData As String = ""
-        Dim nodeNumber As Integer = 0
         Dim authenticatedUsers As String
 
         For Each dr As DataRow In dtChildNodes.Rows
@@ -570,7 +562,6 @@ Public Class navigation_passwords
         Dim dtChildNodes As DataTable = GetChildNodes(PasswordListID)
         Dim nodeCount As Integer = 0
         Dim strFolderPermissionData As String = ""
-        Dim nodeNumber As Integer = 0
         Dim authenticatedUsers As String
 
         For Each dr As DataRow In dtChildNodes.Rows
@@ -671,7 +662,6 @@ Public Class navigation_passwords
     Public Sub BindToDataSet_HideAllNodes(treeView As RadTreeView, intPasswordListID As Integer, ByVal FilterCriteria As String, ByVal ShowFavoritePasswordLists As String)
         Dim rootNode As RadTreeNode
         Dim nodeCount As Integer = 0
-        Dim FilterCriteria_IsPhrase As Boolean = False
 
         '' Get the Site ID of the Site you want to create a tree for.
         Dim SitesInTree As New List(Of SiteDataItem)()
@@ -707,14 +697,12 @@ Public Class navigation_passwords
     ''' Returns True when some row in the table has the given PasswordListID, compared as text.
     ''' </summary>
     Public Function ParentNodeExists(ByVal dataTable As DataTable, ByVal ParentListID As String) As Boolean
-        Dim nodeExists As Boolean = False
-
         For Each dr As DataRow In dataTable.Rows
             If ParentListID = dr("PasswordListID").ToString Then
                 Return True
             End If
         Next
-        Return nodeExists
+        Return False
     End Function
 
     ''' <summary>
@@ -850,9 +838,6 @@ Public Class navigation_passwords
     Sub DisableContextMenuItems()
         Dim dtUserPermissions As New DataTable
 
-        Dim hasPasswordListFullAdmin As Boolean = False
-        Dim hasPasswordListAPIAdmin As Boolean = False
-        Dim hasPasswordListReportsAdmin As Boolean = False
 
         Session("CreatePasswordFolders") = "False"
         Session("CreatePrivatePasswordLists") = "False"
