@@ -251,30 +251,18 @@ Public Class navigation_passwords_aspx
     ''' </summary>
     <DebuggerNonUserCode()>
     Private Sub __BuildControl__control6(ByVal __ctrl As Telerik.Web.UI.AjaxUpdatedControlsCollection)
-        Dim updated1 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control7()
-        __ctrl.Add(updated1)
-        Dim updated2 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control8()
-        __ctrl.Add(updated2)
-        Dim updated3 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control9()
-        __ctrl.Add(updated3)
-        Dim updated4 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control10()
-        __ctrl.Add(updated4)
-        Dim updated5 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control11()
-        __ctrl.Add(updated5)
-        Dim updated6 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control12()
-        __ctrl.Add(updated6)
-        Dim updated7 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control13()
-        __ctrl.Add(updated7)
-        Dim updated8 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control14()
-        __ctrl.Add(updated8)
-        Dim updated9 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control15()
-        __ctrl.Add(updated9)
-        Dim updated10 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control16()
-        __ctrl.Add(updated10)
-        Dim updated11 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control17()
-        __ctrl.Add(updated11)
-        Dim updated12 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control18()
-        __ctrl.Add(updated12)
+        __ctrl.Add(Me.__BuildControl__control7())
+        __ctrl.Add(Me.__BuildControl__control8())
+        __ctrl.Add(Me.__BuildControl__control9())
+        __ctrl.Add(Me.__BuildControl__control10())
+        __ctrl.Add(Me.__BuildControl__control11())
+        __ctrl.Add(Me.__BuildControl__control12())
+        __ctrl.Add(Me.__BuildControl__control13())
+        __ctrl.Add(Me.__BuildControl__control14())
+        __ctrl.Add(Me.__BuildControl__control15())
+        __ctrl.Add(Me.__BuildControl__control16())
+        __ctrl.Add(Me.__BuildControl__control17())
+        __ctrl.Add(Me.__BuildControl__control18())
     End Sub
 
     ''' <summary>
@@ -324,14 +312,10 @@ Public Class navigation_passwords_aspx
 
     <DebuggerNonUserCode()>
     Private Sub __BuildControl__control20(ByVal __ctrl As Telerik.Web.UI.AjaxUpdatedControlsCollection)
-        Dim updated1 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control21()
-        __ctrl.Add(updated1)
-        Dim updated2 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control22()
-        __ctrl.Add(updated2)
-        Dim updated3 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control23()
-        __ctrl.Add(updated3)
-        Dim updated4 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control24()
-        __ctrl.Add(updated4)
+        __ctrl.Add(Me.__BuildControl__control21())
+        __ctrl.Add(Me.__BuildControl__control22())
+        __ctrl.Add(Me.__BuildControl__control23())
+        __ctrl.Add(Me.__BuildControl__control24())
     End Sub
 
     ''' <summary>
@@ -372,12 +356,9 @@ Public Class navigation_passwords_aspx
 
     <DebuggerNonUserCode()>
     Private Sub __BuildControl__control26(ByVal __ctrl As Telerik.Web.UI.AjaxUpdatedControlsCollection)
-        Dim updated1 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control27()
-        __ctrl.Add(updated1)
-        Dim updated2 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control28()
-        __ctrl.Add(updated2)
-        Dim updated3 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control29()
-        __ctrl.Add(updated3)
+        __ctrl.Add(Me.__BuildControl__control27())
+        __ctrl.Add(Me.__BuildControl__control28())
+        __ctrl.Add(Me.__BuildControl__control29())
     End Sub
 
     <DebuggerNonUserCode()>
@@ -422,14 +403,10 @@ Public Class navigation_passwords_aspx
 
     <DebuggerNonUserCode()>
     Private Sub __BuildControl__control31(ByVal __ctrl As Telerik.Web.UI.AjaxUpdatedControlsCollection)
-        Dim updated1 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control32()
-        __ctrl.Add(updated1)
-        Dim updated2 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control33()
-        __ctrl.Add(updated2)
-        Dim updated3 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control34()
-        __ctrl.Add(updated3)
-        Dim updated4 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control35()
-        __ctrl.Add(updated4)
+        __ctrl.Add(Me.__BuildControl__control32())
+        __ctrl.Add(Me.__BuildControl__control33())
+        __ctrl.Add(Me.__BuildControl__control34())
+        __ctrl.Add(Me.__BuildControl__control35())
     End Sub
 
     ''' <summary>
@@ -453,8 +430,7 @@ Public Class navigation_passwords_aspx
 
     <DebuggerNonUserCode()>
     Private Sub __BuildControl__control37(ByVal __ctrl As Telerik.Web.UI.AjaxUpdatedControlsCollection)
-        Dim updated1 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control38()
-        __ctrl.Add(updated1)
+        __ctrl.Add(Me.__BuildControl__control38())
     End Sub
 
     <DebuggerNonUserCode()>
@@ -477,8 +453,7 @@ Public Class navigation_passwords_aspx
 
     <DebuggerNonUserCode()>
     Private Sub __BuildControl__control40(ByVal __ctrl As Telerik.Web.UI.AjaxUpdatedControlsCollection)
-        Dim updated1 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control41()
-        __ctrl.Add(updated1)
+        __ctrl.Add(Me.__BuildControl__control41())
     End Sub
 
     <DebuggerNonUserCode()>
@@ -499,8 +474,7 @@ Public Class navigation_passwords_aspx
 
     <DebuggerNonUserCode()>
     Private Sub __BuildControl__control43(ByVal __ctrl As Telerik.Web.UI.AjaxUpdatedControlsCollection)
-        Dim updated1 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control44()
-        __ctrl.Add(updated1)
+        __ctrl.Add(Me.__BuildControl__control44())
     End Sub
 
     <DebuggerNonUserCode()>
@@ -521,8 +495,7 @@ Public Class navigation_passwords_aspx
 
     <DebuggerNonUserCode()>
     Private Sub __BuildControl__control46(ByVal __ctrl As Telerik.Web.UI.AjaxUpdatedControlsCollection)
-        Dim updated1 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control47()
-        __ctrl.Add(updated1)
+        __ctrl.Add(Me.__BuildControl__control47())
     End Sub
 
     <DebuggerNonUserCode()>
@@ -551,10 +524,8 @@ Public Class navigation_passwords_aspx
 
     <DebuggerNonUserCode()>
     Private Sub __BuildControl__control49(ByVal __ctrl As Telerik.Web.UI.AjaxUpdatedControlsCollection)
-        Dim updated1 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control50()
-        __ctrl.Add(updated1)
-        Dim updated2 As Telerik.Web.UI.AjaxUpdatedControl = Me.__BuildControl__control51()
-        __ctrl.Add(updated2)
+        __ctrl.Add(Me.__BuildControl__control50())
+        __ctrl.Add(Me.__BuildControl__control51())
     End Sub
 
     <DebuggerNonUserCode()>
@@ -571,24 +542,15 @@ Public Class navigation_passwords_aspx
     ''' </summary>
     <DebuggerNonUserCode()>
     Private Sub __BuildControl__control4(ByVal __ctrl As Telerik.Web.UI.AjaxSettingsCollection)
-        Dim setting1 As Telerik.Web.UI.AjaxSetting = Me.__BuildControl__control5()
-        __ctrl.Add(setting1)
-        Dim setting2 As Telerik.Web.UI.AjaxSetting = Me.__BuildControl__control19()
-        __ctrl.Add(setting2)
-        Dim setting3 As Telerik.Web.UI.AjaxSetting = Me.__BuildControl__control25()
-        __ctrl.Add(setting3)
-        Dim setting4 As Telerik.Web.UI.AjaxSetting = Me.__BuildControl__control30()
-        __ctrl.Add(setting4)
-        Dim setting5 As Telerik.Web.UI.AjaxSetting = Me.__BuildControl__control36()
-        __ctrl.Add(setting5)
-        Dim setting6 As Telerik.Web.UI.AjaxSetting = Me.__BuildControl__control39()
-        __ctrl.Add(setting6)
-        Dim setting7 As Telerik.Web.UI.AjaxSetting = Me.__BuildControl__control42()
-        __ctrl.Add(setting7)
-        Dim setting8 As Telerik.Web.UI.AjaxSetting = Me.__BuildControl__control45()
-        __ctrl.Add(setting8)
-        Dim setting9 As Telerik.Web.UI.AjaxSetting = Me.__BuildControl__control48()
-        __ctrl.Add(setting9)
+        __ctrl.Add(Me.__BuildControl__control5())
+        __ctrl.Add(Me.__BuildControl__control19())
+        __ctrl.Add(Me.__BuildControl__control25())
+        __ctrl.Add(Me.__BuildControl__control30())
+        __ctrl.Add(Me.__BuildControl__control36())
+        __ctrl.Add(Me.__BuildControl__control39())
+        __ctrl.Add(Me.__BuildControl__control42())
+        __ctrl.Add(Me.__BuildControl__control45())
+        __ctrl.Add(Me.__BuildControl__control48())
     End Sub
 
     <DebuggerNonUserCode()>
@@ -809,8 +771,7 @@ Public Class navigation_passwords_aspx
 
     <DebuggerNonUserCode()>
     Private Sub __BuildControl__control52(ByVal __ctrl As Telerik.Web.UI.RadTreeNodeBindingCollection)
-        Dim binding As Telerik.Web.UI.RadTreeNodeBinding = Me.__BuildControl__control53()
-        __ctrl.Add(binding)
+        __ctrl.Add(Me.__BuildControl__control53())
     End Sub
 
     <DebuggerNonUserCode()>
@@ -867,16 +828,11 @@ Public Class navigation_passwords_aspx
 
     <DebuggerNonUserCode()>
     Private Sub __BuildControl__control55(ByVal __ctrl As Telerik.Web.UI.RadMenuItemCollection)
-        Dim item1 As Telerik.Web.UI.RadMenuItem = Me.__BuildControl__control56()
-        __ctrl.Add(item1)
-        Dim item2 As Telerik.Web.UI.RadMenuItem = Me.__BuildControl__control57()
-        __ctrl.Add(item2)
-        Dim item3 As Telerik.Web.UI.RadMenuItem = Me.__BuildControl__control58()
-        __ctrl.Add(item3)
-        Dim item4 As Telerik.Web.UI.RadMenuItem = Me.__BuildControl__control59()
-        __ctrl.Add(item4)
-        Dim item5 As Telerik.Web.UI.RadMenuItem = Me.__BuildControl__control60()
-        __ctrl.Add(item5)
+        __ctrl.Add(Me.__BuildControl__control56())
+        __ctrl.Add(Me.__BuildControl__control57())
+        __ctrl.Add(Me.__BuildControl__control58())
+        __ctrl.Add(Me.__BuildControl__control59())
+        __ctrl.Add(Me.__BuildControl__control60())
     End Sub
 
     <DebuggerNonUserCode()>
@@ -899,8 +855,7 @@ Public Class navigation_passwords_aspx
 
     <DebuggerNonUserCode()>
     Private Sub __BuildControl__control54(ByVal __ctrl As Telerik.Web.UI.RadTreeViewContextMenuCollection)
-        Dim menu As Telerik.Web.UI.RadTreeViewContextMenu = Me.__BuildControlMainContextMenu()
-        __ctrl.Add(menu)
+        __ctrl.Add(Me.__BuildControlMainContextMenu())
     End Sub
 
     <DebuggerNonUserCode()>
