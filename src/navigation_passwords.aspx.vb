@@ -838,7 +838,6 @@ Public Class navigation_passwords
     Sub DisableContextMenuItems()
         Dim dtUserPermissions As New DataTable
 
-
         Session("CreatePasswordFolders") = "False"
         Session("CreatePrivatePasswordLists") = "False"
         Session("CreateSharedPasswordLists") = "False"
